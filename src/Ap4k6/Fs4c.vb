@@ -3,7 +3,7 @@ Namespace Ap4k6
 ''' Describes a unit made up of squads.
 ''' </summary>
 Public Class Fs4c
-    Inherits Bp14
+    Inherits Units.UnitBase
 
 #Region "Properties"
     ''' <summary>
@@ -11,7 +11,7 @@ Public Class Fs4c
     ''' ArgumentException. With no squads, every total below is zero.
     ''' </summary>
     Public Squads As New Dictionary(Of String, t5W6)
-    Public Property eSquadState
+    Public Property eSquadState As eSquadState
 #End Region
 
 #Region "Methods"

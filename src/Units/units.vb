@@ -654,4 +654,112 @@ Public Class Company : Inherits UnitBase
 
 End Class
 
+''' <summary>
+''' The leaf of the tree. It holds its own mechs and vehicles (any objects, such as names) and its
+''' own figures, which start at zero like the counters of UnitBase.
+''' </summary>
+Public Class Lance : Inherits UnitBase
+    Public Mechs As New List(Of Object)
+    Public Vees As New List(Of Object)
+    Public IsCommand As Boolean = False
+    Public TargetCategory As Int32 = 0
+    Public TotalTroops As Int32 = 0
+    Public MissingTroops As Int32 = 0
+    Public UnpaidTroops As Int32 = 0
+    Public UnsuppliedTroops As Int32 = 0
+    Public MonthsNoneMissing As Int32 = 0
+    Public TotalSL As Int32 = 0
+    Public TotalCP As Int32 = 0
+    Public ContractMod As Single = 0
+    Public CapTechMod As Single = 0
+    Public SalMod As Single = 0
+    Public RepMod As Single = 0
+
+    Public Sub New(ByVal UnitName As String)
+        Name = UnitName
+    End Sub
+
+    Public Function CountMechs() As Int32
+        Return Mechs.Count
+    End Function
+
+    Public Function CountVees() As Int32
+        Return Vees.Count
+    End Function
+
+    Public Sub CollectMechs(ByRef Units)
+        For Each Mech In Mechs
+            Units.Add(Mech)
+        Next
+    End Sub
+
+    Public Sub CollectVees(ByRef Units)
+        For Each Vee In Vees
+            Units.Add(Vee)
+        Next
+    End Sub
+
+#Region "Morale & Support"
+    Public Function CountUnpaidTroops() As Int64
+        Return UnpaidTroops
+    End Function
+
+    Public Function CountUnsuppliedTroops() As Int64
+        Return UnsuppliedTroops
+    End Function
+
+    Public Function CountTotalTroops() As Int64
+        Return TotalTroops
+    End Function
+
+    Public Function CountMissingTroops() As Int64
+        Return MissingTroops
+    End Function
+
+    Public Function MonthsWithoutMissing() As Int64
+        Return MonthsNoneMissing
+    End Function
+
+    Public Function ContractRateMod() As Single
+        Return ContractMod
+    End Function
+
+    Public Function CapTechRateMod() As Single
+        Return CapTechMod
+    End Function
+
+    Public Function SalRateMod() As Single
+        Return SalMod
+    End Function
+
+    Public Function GetTotalSL() As Int64
+        Return TotalSL
+    End Function
+
+    Public Function GetTotalCP() As Int32
+        Return TotalCP
+    End Function
+
+    Public Function RepRateMod() As Single
+        Return RepMod
+    End Function
+
+    Public Function NumTargetCategory(ByVal Category) As Int32
+        Return If(TargetCategory = Category, Mechs.Count + Vees.Count, 0)
+    End Function
+
+    ''' <summary>
+    ''' With CommandOnly, only a command lance counts its units.
+    ''' </summary>
+    Public Function NumUnitsCommand(Optional ByVal CommandOnly As Boolean = False) As Int32
+        Return If(CommandOnly AndAlso Not IsCommand, 0, Mechs.Count + Vees.Count)
+    End Function
+
+    Public Function NumLeastTargetCat(ByVal Category) As Int32
+        Return If(TargetCategory >= Category, Mechs.Count + Vees.Count, 0)
+    End Function
+#End Region
+
+End Class
+
 End Namespace
