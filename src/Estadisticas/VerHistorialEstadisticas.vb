@@ -31,8 +31,11 @@ Public Class VerHistorialEstadisticas
             BotonReserva.Enabled = False
             ' Configurar la apariencia del DataGridView de estadísticas
             ConfigurarDataGridView()
+            CargarHorarios()
+            CargarCapacidades()
+            CargarProyector()
             ' Cargar datos en el DataGridView de estadísticas
-            Dim estadisticas = New Object()
+            Dim estadisticas = New Aulas()
             DgvAulasDisponibles.DataSource = estadisticas.ObtenerAulas()
         Catch ex As Exception
             MessageBox.Show("Error al cargar el formulario: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -190,8 +193,9 @@ Public Class VerHistorialEstadisticas
             ' .Date drops the time part, so only the calendar day is used.
             Dim fecha As Date = SelecFecha.Value.Date  ' Tomar solo la fecha seleccionada (sin la hora)
 
-            Dim estadisticas = New Object()
-            Dim aulasDisponibles As DataTable
+            Dim estadisticas = New Aulas()
+            Dim aulasDisponibles As DataTable = estadisticas.BuscarDisponibles(fecha, SelecHorIni.SelectedItem.ToString(), SelecHorFin.SelectedItem.ToString(), numeroCapacidad, proyector)
+            DgvAulasDisponibles.DataSource = aulasDisponibles
 
             ' Habilitar el botón de reserva si hay resultados
             BotonReserva.Enabled = (aulasDisponibles.Rows.Count > 0)
