@@ -22,11 +22,9 @@ Public Class AulasTests
                          New NpgsqlParameter("proyector", proyector), New NpgsqlParameter("disponible", disponible)).Rows(0)(0)
     End Function
 
-    Private Shared Sub NuevaReserva(idaula As Integer, fecha As Date, inicio As String, fin As String)
-        Consultar("INSERT INTO reservas (idaula, profesor, materia, fecha, horainicio, horafin) " &
-                  "VALUES (@idaula, 'otro@prueba.test', 'Física', @fecha, CAST(@inicio AS time), CAST(@fin AS time))",
-                  New NpgsqlParameter("idaula", idaula), New NpgsqlParameter("fecha", fecha),
-                  New NpgsqlParameter("inicio", inicio), New NpgsqlParameter("fin", fin))
+    Private Shared Sub NuevaReserva(idaula As Integer, fecha As Date, inicio As String, fin As String, Optional correo As String = "otro@prueba.test")
+        Dim reservas As New Reservas With {.Correo_electronico = correo}
+        reservas.Reservar(idaula, "Física", fecha, inicio, fin)
     End Sub
 
     Private Shared Function IdAulas(tabla As DataTable) As List(Of Integer)
@@ -117,5 +115,51 @@ Public Class AulasTests
         Dim sinProyectorLibres = IdAulas(New Aulas().BuscarDisponibles(Dia, "11:00", "12:00", 25, "No"))
         Assert.Contains(sinProyector, sinProyectorLibres)
         Assert.DoesNotContain(otraHora, sinProyectorLibres)
+    End Sub
+
+    <Fact>
+    Public Sub MisReservasMuestraSoloLasDelProfesor()
+        Dim aula = NuevaAula("Prueba reservas", 30, True)
+        NuevaReserva(aula, Dia, "10:00", "11:00", "ana@prueba.test")
+        NuevaReserva(aula, Dia, "12:00", "13:00")
+        Using ventana = AbrirVentana("ana@prueba.test")
+            Assert.Empty(Dialogos(Sub() Control(ventana, "BotonMisReservas").PerformClick()))
+            Dim filas As DataTable = ventana.DgvAulasDisponibles.DataSource
+
+            Assert.Equal(1, filas.Rows.Count)
+            Assert.Equal(New Object() {"Prueba reservas", Dia, New TimeSpan(10, 0, 0)}, {filas.Rows(0)("aula"), filas.Rows(0)("fecha"), filas.Rows(0)("horainicio")})
+            Assert.Equal("Hora Inicio", ventana.DgvAulasDisponibles.Columns("horainicio").HeaderText)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FormularioGuardaLaReservaYElAulaDejaDeEstarLibre()
+        Dim aula = NuevaAula("Prueba formulario", 30, True)
+        Using formulario As New FormReserva("ana@prueba.test")
+            Assert.Empty(Dialogos(AddressOf formulario.Show))
+            Control(formulario, "CBAula").SelectedValue = aula
+            Control(formulario, "SelecFecha").Value = Dia
+            Control(formulario, "SelecHorIni").SelectedItem = "10:00"
+            Control(formulario, "SelecHorFin").SelectedItem = "12:00"
+            Control(formulario, "TBMateria").Text = "Historia"
+            Assert.Equal({"Información"}, Dialogos(Sub() Control(formulario, "BotonReservar").PerformClick()))
+        End Using
+
+        Dim reserva = New Reservas With {.Correo_electronico = "ana@prueba.test"}.VerReservas().Rows(0)
+        Assert.Equal(New Object() {"Prueba formulario", "Historia", Dia, New TimeSpan(10, 0, 0), New TimeSpan(12, 0, 0)},
+                     {reserva("aula"), reserva("materia"), reserva("fecha"), reserva("horainicio"), reserva("horafin")})
+        Assert.DoesNotContain(aula, IdAulas(New Aulas().BuscarDisponibles(Dia, "11:00", "12:00", 15, "Sí")))
+    End Sub
+
+    <Fact>
+    Public Sub SinProfesorNoHayReservasQueVerNiGuardar()
+        Assert.Empty(New Reservas With {.Correo_electronico = "nadie@prueba.test"}.VerReservas().Rows)
+        Using ventana = AbrirVentana("")
+            Assert.Equal({"Error"}, Dialogos(Sub() Control(ventana, "BotonMisReservas").PerformClick()))
+        End Using
+        Using formulario As New FormReserva("")
+            Assert.Empty(Dialogos(AddressOf formulario.Show))
+            Assert.Equal({"Error"}, Dialogos(Sub() Control(formulario, "BotonReservar").PerformClick()))
+        End Using
     End Sub
 End Class

@@ -218,7 +218,7 @@ Public Class VerHistorialEstadisticas
     ' Abrir Formulario de Reserva
     Private Sub AbrirReserva(ByVal sender As Object, ByVal e As EventArgs)
         ' Abrir el formulario de reserva
-        Dim frm = New Object()
+        Dim frm = New FormReserva(CorreoUsuarioAutenticado)
         frm.Show()
     End Sub
 
@@ -232,7 +232,7 @@ Public Class VerHistorialEstadisticas
             End If
 
             ' Crear una instancia del objeto que obtiene las reservas
-            Dim reservasObj = New Object()
+            Dim reservasObj = New Reservas()
             ' Bookings are looked up by the signed-in user's email.
             reservasObj.Correo_electronico = CorreoUsuarioAutenticado
 
