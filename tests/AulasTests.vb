@@ -36,7 +36,7 @@ Public Class AulasTests
     End Function
 
     ' Runs the action, closing each message box it opens, and returns their captions.
-    Friend Shared Function Dialogos(accion As Action) As List(Of String)
+    Private Shared Function Dialogos(accion As Action) As List(Of String)
         Dim titulos As New List(Of String)
         Using reloj As New Timer With {.Interval = 100}
             AddHandler reloj.Tick, Sub()
@@ -52,7 +52,7 @@ Public Class AulasTests
     End Function
 
     ' Opens the window as Sub Main does.
-    Friend Shared Function AbrirVentana(correo As String) As VerHistorialEstadisticas
+    Private Shared Function AbrirVentana(correo As String) As VerHistorialEstadisticas
         Dim ventana As New VerHistorialEstadisticas With {.CorreoUsuarioAutenticado = correo}
         Assert.Empty(Dialogos(AddressOf ventana.Show))
         Return ventana
