@@ -89,6 +89,11 @@ Public Class AulasTests
             Assert.Contains(libre, IdAulas(filas))
             Assert.All(filas.AsEnumerable(), Sub(fila) Assert.True(fila("capacidad") >= 60 AndAlso fila("proyector")))
             Assert.True(Control(ventana, "BotonReserva").Enabled)
+
+            Assert.Empty(Dialogos(Sub() Control(ventana, "BotonReserva").PerformClick()))
+            Using formulario = Application.OpenForms.OfType(Of FormReserva)().Single()
+                Assert.True(formulario.Visible)
+            End Using
         End Using
     End Sub
 
