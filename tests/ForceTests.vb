@@ -59,7 +59,7 @@ Public Class ForceTests
         Assert.Equal(3, regiment.NumUnitsCommand(True))
     End Sub
 
-    ' A unit of two squads of the given types and states.
+    ' A unit of two squads, an Infantry and an Armor one; the second is in the given state.
     Private Shared Function NewUnit(Optional secondState As eSquadState = eSquadState.Active) As Fs4c
         Dim unit As New Fs4c("Wolves")
         unit.Squads.Add("Alpha", New t5W6 With {.SquadType = "Infantry", .SquadCount = 2, .PersonnelPerSquad = 7,
