@@ -1,5 +1,3 @@
-Imports System.Drawing
-
 Namespace Estadisticas
 ''' <summary>
 ''' Rooms and the user's bookings share one grid. The controls are typed as Object, so member calls
@@ -60,7 +58,7 @@ Public Class VerHistorialEstadisticas
             ' Configurar el estilo de las columnas y encabezados
             .ColumnHeadersDefaultCellStyle.BackColor = Color.FromArgb(40, 40, 40) ' Color de fondo de los encabezados
             .ColumnHeadersDefaultCellStyle.ForeColor = Color.White ' Color de texto de los encabezados
-            .ColumnHeadersDefaultCellStyle.Font = New System.Drawing.Font("Segoe UI", 10, FontStyle.Bold) ' Fuente de los encabezados
+            .ColumnHeadersDefaultCellStyle.Font = New Font("Segoe UI", 10, FontStyle.Bold) ' Fuente de los encabezados
             ' Without this, visual styles override the header colours set above.
             .EnableHeadersVisualStyles = False ' Desactivar los estilos visuales predeterminados de los encabezados
 
