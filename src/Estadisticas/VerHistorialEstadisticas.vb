@@ -203,7 +203,7 @@ Public Class VerHistorialEstadisticas
                 ' The message repeats each filter so the teacher can see what was searched. The
                 ' date is written as yyyy-MM-dd.
                 Dim mensaje As String = "No hay aulas disponibles para el horario seleccionado." & vbCrLf & "Fecha: " & fecha.ToString("yyyy-MM-dd") & vbCrLf &
-                                        "Capacidad: " & CStr(numeroCapacidad) & " alumnos" & vbCrLf & "Proyector: " & proyector
+                                        "Capacidad: " & numeroCapacidad & " alumnos" & vbCrLf & "Proyector: " & proyector
                 MessageBox.Show(mensaje, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ' When nothing matches, the grid goes back to the full room list instead of
                 ' staying empty.
