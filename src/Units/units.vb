@@ -105,15 +105,15 @@ Public Class Regiment : Inherits UnitBase
     ''' present times 5000. For 120 total and 8 missing it gives 112 * 5000 = 560000.
     ''' </summary>
     Public Function YearsOfBackPayDue() As Int64 'YearsOfBackPayDue
-        Dim PayDue As Int64 = 0
-        Dim UnpaidTroops As Int64 = 0
+        Dim TotalTroops As Int64 = 0
+        Dim MissingTroops As Int64 = 0
 
         For Each Bat As Battalion In Battalions.Values
-            PayDue += Bat.CountTotalTroops()
-            UnpaidTroops += Bat.CountMissingTroops()
+            TotalTroops += Bat.CountTotalTroops()
+            MissingTroops += Bat.CountMissingTroops()
         Next
         ' Both operands are Int64, so the multiplication by 5000 is done in Int64.
-        Return (PayDue - UnpaidTroops) * 5000
+        Return (TotalTroops - MissingTroops) * 5000
     End Function
 
     Public Function CountTotalTroops() As Int64 'TotalTroops
@@ -319,14 +319,14 @@ Public Class Battalion : Inherits UnitBase
     ''' Uses the same head-count formula as the regiment, limited to this battalion's companies.
     ''' </summary>
     Public Function YearsOfBackPayDue() As Int64 'YearsOfBackPayDue
-        Dim PayDue As Int64 = 0
-        Dim UnpaidTroops As Int64 = 0
+        Dim TotalTroops As Int64 = 0
+        Dim MissingTroops As Int64 = 0
 
         For Each CO As Company In Companies.Values
-            PayDue += CO.CountTotalTroops()
-            UnpaidTroops += CO.CountMissingTroops()
+            TotalTroops += CO.CountTotalTroops()
+            MissingTroops += CO.CountMissingTroops()
         Next
-        Return (PayDue - UnpaidTroops) * 5000
+        Return (TotalTroops - MissingTroops) * 5000
     End Function
 
     Public Function CountTotalTroops() As Int64 'TotalTroops
@@ -518,15 +518,15 @@ Public Class Company : Inherits UnitBase
     ''' Uses the same head-count formula, limited to this company's lances.
     ''' </summary>
     Public Function YearsOfBackPayDue() As Int64 'YearsOfBackPayDue
-        Dim PayDue As Int64 = 0
-        Dim UnpaidTroops As Int64 = 0
+        Dim TotalTroops As Int64 = 0
+        Dim MissingTroops As Int64 = 0
 
         For Each Lance As Lance In Lances.Values
             ' Called without parentheses, which in Visual Basic still invokes the lance method.
-            PayDue += Lance.CountTotalTroops
-            UnpaidTroops += Lance.CountMissingTroops
+            TotalTroops += Lance.CountTotalTroops
+            MissingTroops += Lance.CountMissingTroops
         Next
-        Return (PayDue - UnpaidTroops) * 5000
+        Return (TotalTroops - MissingTroops) * 5000
     End Function
 
     Public Function CountTotalTroops() As Int64 'TotalTroops
